@@ -10,6 +10,14 @@ Public Class Form1Tests
             Assert.Matches("^[0-9A-Za-z]{16}$", result)
             Assert.Equal(result, Clipboard.GetText())
             Assert.Equal("已复制字符到剪贴板，按Ctrl+V粘贴", form.Controls("Label2").Text)
+            form.Controls("TextBox1").Text = "2000"
+            CType(form.Controls("Button1"), Button).PerformClick()
+            result = form.Controls("TextBox2").Text
+            Assert.Equal(62, result.Distinct().Count())
+            form.Controls("TextBox1").Text = ""
+            CType(form.Controls("Button1"), Button).PerformClick()
+            Assert.Equal("", form.Controls("TextBox2").Text)
+            Assert.Equal(result, Clipboard.GetText())
         End Using
     End Sub
 
@@ -21,6 +29,8 @@ Public Class Form1Tests
             form.Controls("TextBox1").Text = "abc"
             Assert.Equal(0, Len(form.generate()))
             form.Controls("TextBox1").Text = ""
+            Assert.Equal(0, Len(form.generate()))
+            form.Controls("TextBox1").Text = "-3"
             Assert.Equal(0, Len(form.generate()))
         End Using
     End Sub
