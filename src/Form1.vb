@@ -4,21 +4,21 @@ Public Class Form1
         ' Val reads only the leading number, so "12ab" gives 12 and "abc" gives 0; a negative count gives 0.
         Dim num As Integer = Math.Max(0, Val(TextBox1.Text))
         Dim c(0 To 61) As String
-        Dim x As Integer = 48
-        Dim num_start As Integer = 65
-        Dim char_start As Integer = 97
+        Dim digit_start As Integer = 48
+        Dim upper_start As Integer = 65
+        Dim lower_start As Integer = 97
         '生成可以随机得到的字符串
         For i As Integer = 0 To 9
-            c(i) = Chr(x)
-            x += 1
+            c(i) = Chr(digit_start)
+            digit_start += 1
         Next
         For i As Integer = 10 To 35
-            c(i) = Chr(num_start)
-            num_start += 1
+            c(i) = Chr(upper_start)
+            upper_start += 1
         Next
         For i As Integer = 36 To 61
-            c(i) = Chr(char_start)
-            char_start += 1
+            c(i) = Chr(lower_start)
+            lower_start += 1
         Next
         ' A count of 0 leaves this array empty and code stays Nothing.
         Dim all_code(0 To (num - 1)) As String
